@@ -1,0 +1,8 @@
+Namespace Config
+
+    Friend Enum LicenseStatus
+        Unregistered
+        Registered
+    End Enum
+
+End Namespace
