@@ -12,15 +12,15 @@ Namespace Config
         ''' to the array do not change it.
         ''' </summary>
         Friend ConfigDirectoryParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.ApplicationData), PathCombiner.Instance.Invoke("", AppNameProvider.Instance.Invoke(), "")}
-        Friend ConfigDirectory As String = InstanceHolder04.Instance2.Invoke(ConfigDirectoryParts)
+        Friend ConfigDirectory As String = PathPartsCombiner.Instance.Invoke(ConfigDirectoryParts)
         ''' <summary>
         ''' Built from the same calls as ConfigDirectoryParts but kept as its own array, so changing
         ''' one set of parts leaves the others unchanged.
         ''' </summary>
         Friend SettingsDirectoryParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.ApplicationData), PathCombiner.Instance.Invoke("", AppNameProvider.Instance.Invoke(), "")}
-        Friend SettingsFilePath As String = InstanceHolder04.Instance2.Invoke(SettingsDirectoryParts)
+        Friend SettingsFilePath As String = PathPartsCombiner.Instance.Invoke(SettingsDirectoryParts)
         Friend ProfileDirectoryParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.ApplicationData), PathCombiner.Instance.Invoke("", AppNameProvider.Instance.Invoke(), "")}
-        Friend ProfileFilePath As String = InstanceHolder04.Instance2.Invoke(ProfileDirectoryParts)
+        Friend ProfileFilePath As String = PathPartsCombiner.Instance.Invoke(ProfileDirectoryParts)
         Friend DebugMode As Boolean = False
         Friend VerboseLogging As Boolean = False
         ''' <summary>
@@ -50,17 +50,17 @@ Namespace Config
         ''' the others pass ApplicationData.
         ''' </summary>
         Friend CacheDirectoryParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.LocalApplicationData), ""}
-        Friend CacheDirectory As String = InstanceHolder04.Instance2.Invoke(CacheDirectoryParts)
+        Friend CacheDirectory As String = PathPartsCombiner.Instance.Invoke(CacheDirectoryParts)
         Friend RoamingCacheParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.ApplicationData), ""}
-        Friend RoamingCacheDirectory As String = InstanceHolder04.Instance2.Invoke(RoamingCacheParts)
+        Friend RoamingCacheDirectory As String = PathPartsCombiner.Instance.Invoke(RoamingCacheParts)
         Friend LogDirectoryParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.LocalApplicationData), ""}
-        Friend LogDirectory As String = InstanceHolder04.Instance2.Invoke(LogDirectoryParts)
+        Friend LogDirectory As String = PathPartsCombiner.Instance.Invoke(LogDirectoryParts)
         Friend TempDirectoryParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.ApplicationData), ""}
-        Friend TempDirectory As String = InstanceHolder04.Instance2.Invoke(TempDirectoryParts)
+        Friend TempDirectory As String = PathPartsCombiner.Instance.Invoke(TempDirectoryParts)
         Friend BackupDirectoryParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.ApplicationData), ""}
-        Friend BackupDirectory As String = InstanceHolder04.Instance2.Invoke(BackupDirectoryParts)
+        Friend BackupDirectory As String = PathPartsCombiner.Instance.Invoke(BackupDirectoryParts)
         Friend RecoveryDirectoryParts As String() = {SpecialFolderResolver.Instance.Invoke(Environment.SpecialFolder.ApplicationData), ""}
-        Friend RecoveryDirectory As String = InstanceHolder04.Instance2.Invoke(RecoveryDirectoryParts)
+        Friend RecoveryDirectory As String = PathPartsCombiner.Instance.Invoke(RecoveryDirectoryParts)
         Friend DefaultLanguage As String
         Friend ApplicationTitle As String
         Friend AuthorName As String

@@ -12,8 +12,8 @@ Namespace Config
         Friend Instance As Func(Of String) = Function() GetType(AppNameProvider).Assembly.GetName().Name
     End Module
 
-    Friend Module InstanceHolder04
-        Friend Instance2 As Func(Of String(), String) = Function(parts) Path.Combine(parts)
+    Friend Module PathPartsCombiner
+        Friend Instance As Func(Of String(), String) = Function(parts) Path.Combine(parts)
     End Module
 
     Friend Module PathAppender
