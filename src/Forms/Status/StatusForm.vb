@@ -12,7 +12,7 @@ Namespace Forms.Status
         ''' The tick count is appended without a separator and goes negative after about 24.9 days
         ''' of uptime. Forms created in the same tick share this path.
         ''' </summary>
-        Friend TempPath As String = Alphaleonis.Win32.Filesystem.Path.GetTempPath() & CStr(Environment.TickCount)
+        Friend TempPath As String = Alphaleonis.Win32.Filesystem.Path.GetTempPath() & Environment.TickCount
         Friend Sources As List(Of BackupItem) = New List(Of BackupItem)
         Friend Targets As List(Of BackupItem) = New List(Of BackupItem)
         Friend Backups As List(Of BackupItem) = New List(Of BackupItem)
